@@ -1,0 +1,2 @@
+Public Class EverySpecialDirectory
+End Class
