@@ -102,6 +102,7 @@ Public Class Frm_Lab更新服務員
                 '下載更新檔主記錄檔
                 MyWebClient.DownloadFile(DownloadUrl, destinationFileName)
                 解析記錄檔()
+                If Me.IsDisposed Then Exit Sub
 
                 DownLoadCompressFile = Path.GetFileNameWithoutExtension(NewFileDownloadPath)
 
@@ -112,7 +113,7 @@ Public Class Frm_Lab更新服務員
                     Exit Sub
                 End If
 
-                If VersionInfo2 > VersionInfo1 Then
+                If New Version(VersionInfo2) > New Version(VersionInfo1) Then
                     .Add("搜尋到有新版本。")
 
                     If MsgBox("有新版本是否下載? ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -157,6 +158,7 @@ Public Class Frm_Lab更新服務員
                             .Add("更新檔解壓縮失敗" & Enterkey & s & Enterkey & "請重新下載或是連繫原廠。")
                             NotifyIcon1.Text = "旭麗更新服務員"
                             Me.Show()
+                            Exit Sub
                         End If
                         ListBox1.SelectedIndex = .Count - 1
                         My.Application.DoEvents()
@@ -203,6 +205,7 @@ Public Class Frm_Lab更新服務員
                             NotifyIcon1.Text = "旭麗更新服務員"
 
                             Me.Close()
+                            Exit Sub
                         Else
                             '複製乾淨程式到公共路徑
 
