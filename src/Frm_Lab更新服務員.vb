@@ -18,7 +18,7 @@ Public Class Frm_Lab更新服務員
     Dim ProgramName As String
     Dim AppExeName As String = "PlateMaker.exe"
     Dim AppExeName1 As String = "PlateMaker"
-    Private Sub Frm_PWS更新服務員_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_Lab更新服務員_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If PrevInstance() Then
             MsgBox("旭麗更新服務員已經在執行中。")
             End
@@ -307,7 +307,7 @@ Public Class Frm_Lab更新服務員
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Close()
     End Sub
 
