@@ -67,7 +67,6 @@ Public Class Frm_Lab更新服務員
         下載更新()
     End Sub
     Public Sub 下載更新()
-        Dim IsOffLine As Boolean = False
         Dim msg As String = ""
         Dim s As String
         With ListBox1.Items
@@ -270,7 +269,6 @@ Public Class Frm_Lab更新服務員
         Try
             Using sr As StreamReader = File.OpenText(destinationFileName)
                 Dim s As String
-                Dim I As Integer = 0
                 s = sr.ReadLine
                 Do While Not (s Is Nothing)
                     Dim GetSetting() As String = Split(s, ",")
@@ -286,7 +284,6 @@ Public Class Frm_Lab更新服務員
                         Exit Sub
                     End Try
 
-                    I += 1
                     s = sr.ReadLine
                 Loop
             End Using
@@ -318,7 +315,6 @@ Public Class Frm_Lab更新服務員
         Timer1.Enabled = False
     End Sub
     Public Function 解壓縮檔案(ByVal SourceFile As String, ByVal DestinationFile As String) As String
-        Dim ErrorMessage As String
         If SourceFile.Length > 0 AndAlso DestinationFile.Length > 0 Then
             Try
                 m_ZipUtility.DecompressFile(SourceFile, DestinationFile)
@@ -326,15 +322,12 @@ Public Class Frm_Lab更新服務員
                     File.Delete(SourceFile)
                 End If
 
-                DestinationFile = ""
-                SourceFile = ""
                 Return ""
             Catch ex As Exception
                 If File.Exists(SourceFile) Then
                     File.Delete(SourceFile)
                 End If
-                ErrorMessage = ("解壓縮檔案過程中發生錯誤!" & Environment.NewLine + ex.Message)
-                Return ErrorMessage
+                Return "解壓縮檔案過程中發生錯誤!" & Environment.NewLine + ex.Message
             End Try
         Else
             Return "路徑為空，解壓縮失敗。"
@@ -359,7 +352,7 @@ Public Class Frm_Lab更新服務員
             File.Copy(SourceFile, DestinationFile, True)
         Catch ex As Exception
 
-            Return (ex.Message)
+            Return ex.Message
         End Try
 
         Return ""
@@ -405,7 +398,6 @@ Public Class Frm_Lab更新服務員
         Cursor.Current = Cursors.WaitCursor
         Try
             Message = ""
-            Dim IsOffLine As Boolean = False
             Application.DoEvents()
             If My.Computer.Network.IsAvailable Then
                 Return True
