@@ -4,8 +4,8 @@ Imports System.Text
 Public Class Frm_Lab更新服務員
     Dim DownloadUrl As String
     Dim destinationFileName As String
-    Dim VersionInfo1 As String = ""
-    Dim VersionInfo2 As String = ""
+    Dim InstalledVersion As String = ""
+    Dim LatestVersion As String = ""
     Dim NewFileDownloadPath As String = ""
     Dim DownLoadCompressFile As String
     Dim PublicPath As String = ""
@@ -17,7 +17,7 @@ Public Class Frm_Lab更新服務員
     Dim CompanyNameA As String
     Dim ProgramName As String
     Dim AppExeName As String = "PlateMaker.exe"
-    Dim AppExeName1 As String = "PlateMaker"
+    Dim AppProcessName As String = "PlateMaker"
     Private Sub Frm_Lab更新服務員_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If PrevInstance() Then
             MsgBox("旭麗更新服務員已經在執行中。")
@@ -73,8 +73,8 @@ Public Class Frm_Lab更新服務員
 
             Try
                 .Clear()
-                VersionInfo2 = ""
-                VersionInfo1 = ""
+                LatestVersion = ""
+                InstalledVersion = ""
                 Application.DoEvents()
 
                 Dim MyWebClient As New WebClient()
@@ -105,14 +105,14 @@ Public Class Frm_Lab更新服務員
 
                 DownLoadCompressFile = Path.GetFileNameWithoutExtension(NewFileDownloadPath)
 
-                VersionInfo1 = 取得應用程式版本號碼(ExeFilePathName)
-                If VersionInfo1 = "" Then
+                InstalledVersion = 取得應用程式版本號碼(ExeFilePathName)
+                If InstalledVersion = "" Then
                     Beep()
                     .Add("更新失敗，請連繫原廠。")
                     Exit Sub
                 End If
 
-                If New Version(VersionInfo2) > New Version(VersionInfo1) Then
+                If New Version(LatestVersion) > New Version(InstalledVersion) Then
                     .Add("搜尋到有新版本。")
 
                     If MsgBox("有新版本是否下載? ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -166,14 +166,14 @@ Public Class Frm_Lab更新服務員
                         '複製與刪除檔案
                         '複製乾淨程式到系統路徑
                         If PublicPath.Trim = Replace(My.Application.Info.DirectoryPath.Trim & "\", "\\", "\") Then
-                            Dim IsOff As Integer
+                            Dim RunningProcessId As Integer
                             Do
-                                IsOff = ShowProcess(AppExeName1)
-                                If IsOff = 0 Then
+                                RunningProcessId = ShowProcess(AppProcessName)
+                                If RunningProcessId = 0 Then
                                     Exit Do
                                 End If
                                 MsgBoxA("更新管理員偵測到有一個旭麗管理系統正在執行中，請先儲存您的工作並結束旭麗管理系統" & Enterkey & "直接按下確定鍵，由系統直接關閉並更新到新版本。", "訊息")
-                                CloseProcess(IsOff)
+                                CloseProcess(RunningProcessId)
                                 Application.DoEvents()
                             Loop
 
@@ -275,7 +275,7 @@ Public Class Frm_Lab更新服務員
                     Try
                         ProgramName = GetSetting(0).Trim
 
-                        VersionInfo2 = GetSetting(1).Trim
+                        LatestVersion = GetSetting(1).Trim
                         NewFileDownloadPath = GetSetting(2).Trim
 
                     Catch ex As Exception
